@@ -1,6 +1,6 @@
 ''' <summary>
-''' Starts stubs/console/console_standin.py on a free loopback port for one test and collects the
-''' lines it prints, one per request it served.
+''' Starts stubs/console/console_standin.py on a loopback port for one test and collects the lines
+''' it prints, one per request it served.
 ''' </summary>
 Public Class ConsoleStandIn
     Implements IDisposable
@@ -9,17 +9,23 @@ Public Class ConsoleStandIn
     Public ReadOnly Lines As New Concurrent.BlockingCollection(Of String)
     Private ReadOnly Proc As Process
 
-    Public Sub New(Optional ByVal State As String = "running", Optional ByVal ID As String = "console1")
-        Dim Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        Listener.Start()
-        Port = CType(Listener.LocalEndpoint, Net.IPEndPoint).Port
-        Listener.Stop()
+    ''' <summary>Port 0 takes a free one; Sensors names another sensors file than the shipped one.</summary>
+    Public Sub New(Optional ByVal State As String = "running", Optional ByVal ID As String = "console1",
+                   Optional ByVal Port As Integer = 0, Optional ByVal Sensors As String = Nothing)
+        If Port = 0 Then
+            Dim Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            Listener.Start()
+            Port = CType(Listener.LocalEndpoint, Net.IPEndPoint).Port
+            Listener.Stop()
+        End If
+        Me.Port = Port
         Dim Folder As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.Directory.Exists(IO.Path.Combine(Folder, "stubs"))
             Folder = IO.Path.GetDirectoryName(Folder.TrimEnd("/"c))
         Loop
         Dim Info As New ProcessStartInfo("python3", String.Format("-u ""{0}"" --port {1} --state {2} --id {3}",
-            IO.Path.Combine(Folder, "stubs", "console", "console_standin.py"), Port, State, ID))
+            IO.Path.Combine(Folder, "stubs", "console", "console_standin.py"), Port, State, ID) &
+            If(Sensors Is Nothing, "", " --sensors """ & Sensors & """"))
         Info.UseShellExecute = False
         Info.RedirectStandardOutput = True
         Proc = Process.Start(Info)

@@ -5,9 +5,7 @@
 <System.Runtime.InteropServices.ComVisible(True)> _
 <ComClass("ace5a63c-549a-4273-a7ca-ad88f3b8bae3", _
           "F4E6AC43-D92E-4b3c-A242-5ED639B6FEC5", _
-          "f21ec396-f4fc-4d9e-bb5c-7daac5fcc57c"), _
- System.Runtime.InteropServices.ClassInterface( _
-    System.Runtime.InteropServices.ClassInterfaceType.None)> _
+          "f21ec396-f4fc-4d9e-bb5c-7daac5fcc57c")> _
 Public Class RemoteConsole
     Implements _RemoteConsole
     Implements IO.IController
@@ -86,7 +84,7 @@ Public Class RemoteConsole
 #End Region
 
 #Region "ID, BaseURL."
-    Public ReadOnly Property ID() As String Implements _RemoteConsole.ID
+    Public ReadOnly Property ID() As String Implements _RemoteConsole.ID, IO.IController.ID
         Get
             Return IntID
         End Get

@@ -1,5 +1,4 @@
-<Runtime.InteropServices.Guid(RemoteConsoles.ClassId), _
- ComClass(RemoteConsoles.ClassId, _
+<ComClass(RemoteConsoles.ClassId, _
           "22a5f910-ab48-4374-b89a-19f05c468aa8", _
           "ba158f03-5615-4cd2-834a-29fc2f8bbe2d"), _
  System.Runtime.InteropServices.ComVisible(True)> _

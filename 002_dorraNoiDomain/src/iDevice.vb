@@ -183,8 +183,7 @@ End Class
 ''' other fields are replaced on each ReadXML.
 ''' </summary>
 <ComClass(Device.ClassId, Device.InterfaceId, Device.EventsId), _
- System.Runtime.InteropServices.ComVisible(True), _
- System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)> _
+ System.Runtime.InteropServices.ComVisible(True)> _
 Public Class Device
     Implements IO.IDevice
 
@@ -264,7 +263,7 @@ Public Class Device
         End Get
     End Property
 
-    Public ReadOnly Property Category() As Integer Implements IO.IDevice.Category
+    Public ReadOnly Property Category() As Integer
         Get
             Return IntCategory
         End Get
@@ -307,12 +306,12 @@ Public Class Device
     ''' Same request as setting Value but with no value parameter. NativeValue is not changed here
     ''' and only catches up on the next Update.
     ''' </summary>
-    Public Sub Toggle() Implements IO.IDevice.Toggle
+    Public Sub Toggle()
         IntInstance.SendRequest(IntConsole.BaseURL & "io/setsensor.htm?" & _
             ForceUserString(IntConsole.BaseURL) & "sensor=" & Uri.EscapeDataString(IntID))
     End Sub
 
-    Public ReadOnly Property DisplayValue() As String Implements IO.IDevice.DisplayValue
+    Public ReadOnly Property DisplayValue() As String
         Get
             Return IntValue
         End Get

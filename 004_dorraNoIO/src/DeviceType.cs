@@ -19,6 +19,7 @@ namespace dorraNo.IO
 		Button,
 		Socket,
 		Door,
-		Lock
+		Lock,
+		IODevice
 	}
 }
