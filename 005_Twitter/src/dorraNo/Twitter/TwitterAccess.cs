@@ -93,7 +93,7 @@ namespace dorraNo.Twitter {
         {
             get
             {
-                if ((consumerKey == string.Empty) || (consumerSecret == string.Empty)) {
+                if (string.IsNullOrEmpty(consumerKey) || string.IsNullOrEmpty(consumerSecret)) {
                     throw new Exception("The consumer details have not been set");
                 }
                 NameValueCollection parameters = null;
@@ -115,7 +115,7 @@ namespace dorraNo.Twitter {
         [ComVisible(true)]
         public void Authenticate(string pin)
         {
-            if ((consumerKey == string.Empty) || (consumerSecret == string.Empty)) {
+            if (string.IsNullOrEmpty(consumerKey) || string.IsNullOrEmpty(consumerSecret)) {
                 throw new Exception("The consumer details have not been set");
             }
             if (pin == string.Empty) throw new ArgumentException("The PIN can not be blank.", "pin");
@@ -167,7 +167,7 @@ namespace dorraNo.Twitter {
         [ComVisible(true)]
         public void SetAccessDetails(string token, string secret)
         {
-            if ((consumerKey == string.Empty) || (consumerSecret == string.Empty))
+            if (string.IsNullOrEmpty(consumerKey) || string.IsNullOrEmpty(consumerSecret))
             {
                 throw new Exception("The consumer details have not been set");
             }
@@ -186,11 +186,11 @@ namespace dorraNo.Twitter {
         /// <returns>Twitter interface</returns>
         private ITwitter TwitterObject()
         {
-            if ((consumerKey == string.Empty) || (consumerSecret == string.Empty))
+            if (string.IsNullOrEmpty(consumerKey) || string.IsNullOrEmpty(consumerSecret))
             {
                 throw new Exception("The consumer details have not been set");
             }
-            if ((accessToken == string.Empty) || (accessSecret == string.Empty))
+            if (string.IsNullOrEmpty(accessToken) || string.IsNullOrEmpty(accessSecret))
             {
                 throw new Exception("The access token details have not been set");
             }
