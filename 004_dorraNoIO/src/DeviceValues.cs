@@ -43,5 +43,21 @@ namespace dorraNo.IO
 					new DeviceValue( true, "On" ),
 					new DeviceValue( false, "Off" ) } ); }
 		}
+
+		/// <summary>
+		/// Like <see cref="Boolean"/>, with the given captions for true and false.
+		/// </summary>
+		public static DeviceValues BooleanNames( string trueCaption, string falseCaption ) {
+			return new DeviceValues( new DeviceValue[]{
+				new DeviceValue( true, trueCaption ),
+				new DeviceValue( false, falseCaption ) } );
+		}
+
+		/// <summary>
+		/// Every read returns a new instance holding true/"True" and false/"False".
+		/// </summary>
+		public static DeviceValues TrueFalse {
+			get { return BooleanNames( "True", "False" ); }
+		}
 	}
 }

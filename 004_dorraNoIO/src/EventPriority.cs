@@ -12,6 +12,7 @@ namespace dorraNo.IO
 		Unknown,
 		Information,
 		Warning,
-		Severe
+		Severe,
+		HiTech
 	}
 }

@@ -60,9 +60,9 @@ namespace dorraNo.IO.Net2 {
         }
 
         internal void StatusChanged(OemClient.DoorStatusFlags status) {
-            door.UpdateState((status & OemClient.DoorStatusFlags.Locked) == OemClient.DoorStatusFlags.Locked);
-            // Relay 0 follows the Locked flag, in the same way as the door.
-            relay0.UpdateState((status & OemClient.DoorStatusFlags.Locked) == OemClient.DoorStatusFlags.Locked);
+            door.UpdateState((status & OemClient.DoorStatusFlags.Locked) != OemClient.DoorStatusFlags.Locked);
+            // Relay 0 drives the lock, so like the door it reads true (tripped, open) while the Locked flag is clear.
+            relay0.UpdateState((status & OemClient.DoorStatusFlags.Locked) != OemClient.DoorStatusFlags.Locked);
             doorContact.UpdateState((status & OemClient.DoorStatusFlags.Open) == OemClient.DoorStatusFlags.Open);
             psu.UpdateState((status & OemClient.DoorStatusFlags.PowerSupplyFailure) == OemClient.DoorStatusFlags.PowerSupplyFailure);
             // Tamper is inverted: the input reads true when the CasingTamper flag is clear.

@@ -60,7 +60,7 @@ namespace dorraNo.IO.Net2 {
             this.state = state;
         }
 
-        ValueType IDevice.ValueType { get { return ValueType.Boolean; } }
+        IO.ValueType IDevice.ValueType { get { return IO.ValueType.Boolean; } }
 
         IDeviceValues IDevice.Values {
             get { return DeviceValues.TrueFalse; }

@@ -25,11 +25,7 @@ namespace dorraNo.IO.Net2 {
         /// </summary>
         SystemCapabilities ISystem.Capabilities {
             get {
-                return SystemCapabilities.Controllers.
-                    Add(SystemCapabilities.Events).
-                    Add(SystemCapabilities.Devices).
-                    Add(SystemCapabilities.EventReplay).
-                    Add(SystemCapabilities.EventStreaming);
+                return SystemCapabilities.AccessControl | SystemCapabilities.RequiresAuthentication | SystemCapabilities.HasEvents;
             }
         }
 
