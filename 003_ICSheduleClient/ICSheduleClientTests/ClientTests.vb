@@ -72,6 +72,9 @@ Public Class ClientTests
         Assert.Equal(3, Number_Of_Output_Devices)
         Assert.Equal({"Hall light", "Garden socket", "Landing lamp"}, Output_Device_List.Skip(1).Take(3).ToArray())
         Assert.Equal({"1", "2", "4"}, Output_Device_ID.Skip(1).Take(3).ToArray())
+        StandIn.Dispose()
+        Load_Output_Devices()
+        Assert.Equal(0, Number_Of_Output_Devices)
     End Sub
 
     <Fact>
