@@ -64,6 +64,16 @@ Public Class SchedulerTests
     End Sub
 
     <Fact>
+    Public Sub A_window_past_midnight_catches_times_on_both_sides_of_it()
+        Load(Entry("1", "00:00:00", "23:59:58"))
+        First_Run = False
+        Time_Schedule_Last_Checked = DateTime.Today.AddSeconds(-5)
+        Process_Schedule()
+        Assert.Equal("sensor 1 (Hall light) set to 1", Console.NextLine())
+        Assert.Equal("sensor 1 (Hall light) set to 0", Console.NextLine())
+    End Sub
+
+    <Fact>
     Public Sub Dusk_and_dawn_take_the_sun_times()
         Load(Entry("2", "Dusk", "Dawn", TargetType:="Other"))
         WindowOpenedAgo(1)
@@ -75,9 +85,33 @@ Public Class SchedulerTests
     End Sub
 
     <Fact>
-    Public Sub A_simulate_entry_toggles_its_device()
-        Load(Entry("4", Clock(-3600), "Not set", Name:="Simulate (fast delay)"))
+    Public Sub Sun_times_follow_the_clock_s_day_and_zone()
+        Get_Sun_Times()
+        Dim Today As String = Sun_Rise_Time
+        GetType(SunCalculations).GetField("yday", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, (DateTime.Now.DayOfYear + 182) Mod 365)
+        Get_Sun_Times()
+        Assert.Equal(Today, Sun_Rise_Time)
+        Dim Zone As String = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", "Asia/Tokyo")
+        TimeZoneInfo.ClearCachedData()
+        Try
+            For Reading As Integer = 1 To 20
+                Assert.Equal(9, OS())
+            Next
+            Get_Sun_Times()
+            Assert.EndsWith("Offset from GMT 9", Sun_Settings_String)
+        Finally
+            Environment.SetEnvironmentVariable("TZ", Zone)
+            TimeZoneInfo.ClearCachedData()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_simulate_entry_toggles_its_device_by_its_own_times_and_one_without_a_range_is_skipped()
+        Load(Entry("1", Clock(60), Clock(120)), Entry("2", "Not set", "Not set", Name:="Simulate"),
+             Entry("4", "Not set", "Not set", Name:="Simulate (fast delay)"))
         WindowOpenedAgo(1)
+        RandomNumber = 999
         For Tick As Integer = 1 To 500
             Process_Schedule()
             If RandomNumber < 60 Then Exit For
@@ -97,6 +131,8 @@ Public Class SchedulerTests
         Load_Schedule_List()
         Assert.Equal(2, Number_Of_Scheduled_Items)
         Assert.Equal("1", Schedule_Target_ID(1))
+        Load(Enumerable.Repeat(Entry("1", "Not set", "Not set"), 257).ToArray())
+        Assert.Equal(256, Number_Of_Scheduled_Items)
     End Sub
 
     <Fact>
@@ -128,7 +164,8 @@ Public Class SchedulerTests
 
     <Fact>
     Public Sub Dates_enabled_flag_and_Not_set_gate_the_actions()
-        Load(Entry("1", Clock(-10), Clock(-5), StartDate:=DateTime.Today.AddDays(2).ToString("yyyy-MM-dd")),
+        Load(Entry("1", Clock(-10), "Not set", StartDate:="Not set"),
+             Entry("1", Clock(-10), Clock(-5), StartDate:=DateTime.Today.AddDays(2).ToString("yyyy-MM-dd")),
              Entry("2", Clock(-10), Clock(-5), EndDate:=DateTime.Today.AddDays(-2).ToString("yyyy-MM-dd")),
              Entry("3", Clock(-10), Clock(-5), Enabled:="False"),
              Entry("4", "Not set", Clock(-5), EndDate:=DateTime.Today.ToString("yyyy-MM-dd")))

@@ -104,7 +104,8 @@ Module Common
                     X = 0
                     Do
                         Line = objReader.ReadLine()
-                        If Line Is Nothing = False Then
+                        ' Lines past the arrays' last index (256) are not loaded.
+                        If Line Is Nothing = False And Number_Of_Scheduled_Items < UBound(Schedule_Name) Then
                             ' Each line must hold one whole entry. The count goes up before
                             ' parsing, so the first line lands at index 1.
                             Number_Of_Scheduled_Items = Number_Of_Scheduled_Items + 1
@@ -117,6 +118,7 @@ Module Common
                 Call Add_Log_Entry("Schedule data NOT found")
             End If
         Catch Ex As Exception
+            If objReader IsNot Nothing Then objReader.Close()
             Call Add_Log_Entry("Exception Loading Schedule Data -" & Ex.ToString)
         End Try
     End Sub
@@ -253,12 +255,19 @@ Module Common
         Dim Schedule_Start_Date_To_Check As System.DateTime
         Dim Schedule_Set_On_By_Schedule As Boolean
         Dim Simulation_Step_Variation As Integer
+        ' When the previous tick fell on an earlier day the window wraps past midnight: it runs from
+        ' that tick's time to midnight and from midnight to now.
+        Dim Window_Wraps As Boolean = Time_Schedule_Last_Checked.Date < Schedule_Run_Date.Date
 
         If First_Run = False Then                               'Is this a first run of this program        
             For X = 1 To Number_Of_Scheduled_Items              'Step through the events list
                 ' This is set by the on action and the off action alike. A simulated entry is then
                 ' not toggled on the same tick its schedule switched it.
                 Schedule_Set_On_By_Schedule = False
+                ' A date or time that is "Not set" keeps these defaults, not the previous entry's values.
+                Schedule_Start_Date_To_Check = Nothing
+                Schedule_On_Time_To_Check = TimeSpan.Zero
+                Schedule_Off_Time_To_Check = TimeSpan.Zero
                 'Devices that are scheduled to come on at dusk need checking against sunset time, those that come on at dawn are checked against sunrise time
                 If Schedule_On_Time(X) = "Dusk" Then
                     Call Get_Sun_Times()
@@ -294,7 +303,9 @@ Module Common
                 'Loads the date and time information for the schedule entry we are processing. We need dates and times that are used for comparison
                 'in date/time range as DateTime format, but need to be in string format in order for if comparisons to work, we also need a TimeSpan
                 'format for the On and Off times
-                Schedule_Start_Date_To_Check = DateTime.Parse(Schedule_Start_Date(X)).ToShortDateString
+                If Schedule_Start_Date(X) <> "Not set" Then
+                    Schedule_Start_Date_To_Check = DateTime.Parse(Schedule_Start_Date(X)).ToShortDateString
+                End If
                 If Schedule_End_Date(X) <> "Not set" Then
                     Schedule_End_Date_To_Check = DateTime.Parse(Schedule_End_Date(X)).ToShortDateString
                 End If
@@ -309,7 +320,7 @@ Module Common
                         If Schedule_End_Date(X) = "Not set" Or (Schedule_End_Date(X) <> "Not set" And Schedule_End_Date_To_Check >= Schedule_Run_Date.Date) Then
                             ' Example: previous tick 18:00:00, now 18:00:09.733. An on time of
                             ' 18:00:05 falls inside the window and fires.
-                            If Schedule_On_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay And Schedule_On_Time_To_Check <= Schedule_Run_Date.TimeOfDay Then
+                            If (Schedule_On_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay Or Window_Wraps) And (Schedule_On_Time_To_Check <= Schedule_Run_Date.TimeOfDay Or (Window_Wraps And Schedule_On_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay)) Then
                                 Call Add_Log_Entry("Action switch " & Schedule_Target(X) & " On")
                                 If Schedule_Target_Type(X) = "Device" Then
                                     Schedule_Set_On_By_Schedule = True
@@ -320,7 +331,7 @@ Module Common
                     End If
                     If Schedule_Start_Date_To_Check <= Schedule_Run_Date.Date And Schedule_Off_Time(X) <> "Not set" Then
                         If Schedule_End_Date(X) = "Not set" Or (Schedule_End_Date(X) <> "Not set" And Schedule_End_Date_To_Check >= Schedule_Run_Date.Date) Then
-                            If Schedule_Off_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay And Schedule_Off_Time_To_Check <= Schedule_Run_Date.TimeOfDay And Schedule_Enabled(X) = "True" Then
+                            If (Schedule_Off_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay Or Window_Wraps) And (Schedule_Off_Time_To_Check <= Schedule_Run_Date.TimeOfDay Or (Window_Wraps And Schedule_Off_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay)) And Schedule_Enabled(X) = "True" Then
                                 Call Add_Log_Entry("Action switch " & Schedule_Target(X) & " Off")
                                 If Schedule_Target_Type(X) = "Device" Then
                                     Schedule_Set_On_By_Schedule = True
@@ -349,6 +360,8 @@ Module Common
                                         Simulation_Step_Variation = 300
                                     Else
                                         Call Add_Log_Entry("Error in XML simulate value")
+                                        ' No range to draw from, so this entry is not simulated.
+                                        Continue For
                                     End If
                                     ' Next(1, n) returns 1 to n-1, and 59 of those are below 60.
                                     ' With 300 that is 59/299, about 19.7% per tick, or a toggle
@@ -410,15 +423,16 @@ Module Common
                 intReadPosition = intReadPosition + intReadIn
                 intTotalBytes = intTotalBytes - intReadIn
             Loop
+            objResponseStream.Close()
             ' The old file is deleted first because OpenOrCreate does not truncate, and a shorter
             ' response would otherwise leave old bytes behind. The relative path resolves against
             ' the process's current directory.
             IO.File.Delete("dummy.txt")
             objfstream = New FileStream("dummy.txt", FileMode.OpenOrCreate, FileAccess.Write)
             objfstream.Write(arBuffer, 0, intReadPosition)
-            objResponseStream.Close()
             objfstream.Close()
         Catch ex As Exception
+            If TypeOf ex Is WebException AndAlso CType(ex, WebException).Response IsNot Nothing Then CType(ex, WebException).Response.Close()
             Call Add_Log_Entry(ex.Message)
         End Try
     End Sub
@@ -452,12 +466,13 @@ Module Common
                 intReadPosition = intReadPosition + intReadIn
                 intTotalBytes = intTotalBytes - intReadIn
             Loop
+            objResponseStream.Close()
             IO.File.Delete("dummy.txt")
             objfstream = New FileStream("dummy.txt", FileMode.OpenOrCreate, FileAccess.Write)
             objfstream.Write(arBuffer, 0, intReadPosition)
-            objResponseStream.Close()
             objfstream.Close()
         Catch ex As Exception
+            If TypeOf ex Is WebException AndAlso CType(ex, WebException).Response IsNot Nothing Then CType(ex, WebException).Response.Close()
             Call Add_Log_Entry(ex.Message)
         End Try
     End Sub

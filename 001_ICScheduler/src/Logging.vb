@@ -10,6 +10,7 @@ Module Logging
         End If
         Event_Log.Source = "ICScheduler"
         Event_Log.WriteEntry(Entry_to_Add)
+        Event_Log.Dispose()
     End Sub
 
 End Module

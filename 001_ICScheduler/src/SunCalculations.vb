@@ -4,6 +4,10 @@ Module SunCalculations
 
     Public Sub Get_Sun_Times()
         Dim Settings As String
+        ' Read on every run, so a scheduler that runs past midnight or a clock change uses today's
+        ' day and offset.
+        tz = OS()
+        yday = System.DateTime.Now.DayOfYear
         If System_Longitude <> "" Then
             ' Val returns 0 for text that does not start with a number.
             lon = Val(System_Longitude)
@@ -41,7 +45,7 @@ Module SunCalculations
     Dim hour, min, SNhour, SNmin As Integer
     Dim Rhour, Shour, Rmin, Smin As String
     ''' <summary>
-    ''' Set once when the module is first used, like yday below.
+    ''' Set when the module is first used and again by each Get_Sun_Times, like yday below.
     ''' </summary>
     Dim tz As Integer = OS() ' Offset from GMT 
     Dim yday As Integer = (System.DateTime.Now.DayOfYear) ' Day of the year between Jan 1 and Dec 31
@@ -136,7 +140,9 @@ Module SunCalculations
 
         Dim t As DateTime = System.DateTime.Now
         Dim u As DateTime = System.DateTime.UtcNow
-        Dim v = t - u
+        ' The two clock reads are a few ticks apart, so the difference is rounded to whole minutes;
+        ' "+01:00" would otherwise read as 00:59:59.99.
+        Dim v = TimeSpan.FromMinutes(Math.Round((t - u).TotalMinutes))
         Dim tstr As String = v.ToString
         ' Keeps the text before the first colon, so "-05:00:00" gives -5 and a half-hour offset
         ' loses its minutes.

@@ -28,6 +28,14 @@ Public Class iDomainTests
             Next
         End Using
         Assert.Equal({ConsoleState.Running, ConsoleState.Paused, ConsoleState.Unknown, ConsoleState.Dead}, States.ToArray())
+        Dim NoID As New iDomain() With {.BaseURL = "http://127.0.0.1:8090/"}
+        Using Running As New ConsoleStandIn()
+            Dim Remote As RemoteConsole = NoID.Consoles.Add("console1", Running.URL)
+            Remote.Monitor = True
+            Remote.Ping()
+            Assert.Equal(ConsoleState.Running, Remote.State)
+        End Using
+        NoID.Consoles.Dispose()
     End Sub
 
     <Fact>
@@ -100,6 +108,13 @@ Public Class iDomainTests
         Dim Remote As RemoteConsole = Domain.Consoles.Add("console1", "127.0.0.1:1")
         Assert.Throws(Of KeyNotFoundException)(Function() Domain.Consoles("elsewhere"))
         Assert.Throws(Of KeyNotFoundException)(Function() Remote.Devices("no such device"))
+    End Sub
+
+    <Fact>
+    Public Sub A_polling_pass_queued_before_Dispose_ends_quietly()
+        Domain.Consoles.Add("console1", "127.0.0.1:1")
+        Domain.Consoles.Dispose()
+        GetType(RemoteConsoles).GetMethod("PingTimerCallback", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Domain.Consoles, {Nothing})
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -189,7 +189,7 @@ Public Class RemoteConsole
                 URL &= "?sourceid=" & Uri.EscapeDataString(IntInstance.ConsoleID)
             End If
             If IntInstance.BaseURL <> "" Then
-                URL &= "&address=" & Uri.EscapeDataString(IntInstance.BaseURL)
+                URL &= If(URL.Contains("?"), "&", "?") & "address=" & Uri.EscapeDataString(IntInstance.BaseURL)
                 If IntReceiveEvents Then URL &= "&events=1"
             End If
 

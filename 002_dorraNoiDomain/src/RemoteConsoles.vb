@@ -73,7 +73,8 @@ Public Class RemoteConsoles
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
         Dim e As System.Collections.IEnumerator
         SyncLock IntConsoles
-            e = IntConsoles.Values.GetEnumerator
+            ' A copy, so another thread may add, remove or rename consoles while the caller iterates.
+            e = New List(Of RemoteConsole)(IntConsoles.Values).GetEnumerator
         End SyncLock
         Return e
     End Function
@@ -81,7 +82,8 @@ Public Class RemoteConsoles
     Public Shadows Function GetEnumerator1() As System.Collections.Generic.IEnumerator(Of RemoteConsole) Implements System.Collections.Generic.IEnumerable(Of RemoteConsole).GetEnumerator
         Dim e As System.Collections.Generic.IEnumerator(Of RemoteConsole)
         SyncLock IntConsoles
-            e = IntConsoles.Values.GetEnumerator
+            ' A copy, so another thread may add, remove or rename consoles while the caller iterates.
+            e = New List(Of RemoteConsole)(IntConsoles.Values).GetEnumerator
         End SyncLock
         Return e
     End Function
@@ -93,6 +95,9 @@ Public Class RemoteConsoles
     ''' contactable ones.
     ''' </summary>
     Private Sub PingTimerCallback(ByVal State As Object)
+        ' A pass that was queued or started before Dispose may find the list gone.
+        Dim Consoles As Dictionary(Of String, RemoteConsole) = IntConsoles
+        If Consoles Is Nothing Then Exit Sub
         'Determine if we should read detailed data from the device.
         Dim UpdateDevices = (DateTime.UtcNow.Subtract(LastDeviceUpdate).TotalMilliseconds > 5000)
         ' LastDeviceUpdate starts at DateTime.MinValue, so the first tick updates devices. Because
@@ -105,18 +110,21 @@ Public Class RemoteConsoles
         If UpdateFeed Then LastFeedUpdate = DateTime.UtcNow
 
         'Loop through each console.
-        SyncLock IntConsoles
+        SyncLock Consoles
             ' Device updates run synchronously while the console lock is held, so Add, Remove and
             ' UpdateID wait for the whole pass.
-            For Each c In IntConsoles.Values
+            For Each c In Consoles.Values
                 If c.Monitor Then c.CheckPing()
                 If (UpdateDevices Or UpdateFeed) AndAlso c.Contactable Then
                     If UpdateDevices AndAlso c.DevicesEnabled Then c.Devices.Update()
                 End If
             Next
         End SyncLock
-        ' Not re-armed after Dispose, so polling stops once this pass ends.
-        If Not Me.disposed Then PingTimer.Change(pingInterval, System.Threading.Timeout.Infinite)
+        ' Not re-armed after Dispose, so polling stops once this pass ends. Dispose takes the same
+        ' lock, so the timer is not disposed between the test and the call.
+        SyncLock PingTimer
+            If Not Me.disposed Then PingTimer.Change(pingInterval, System.Threading.Timeout.Infinite)
+        End SyncLock
     End Sub
 
 #End Region
@@ -133,11 +141,13 @@ Public Class RemoteConsoles
 
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
-        If Not Me.disposed Then
-            PingTimer.Dispose()
-            IntConsoles = Nothing
-        End If
-        Me.disposed = True
+        SyncLock PingTimer
+            If Not Me.disposed Then
+                PingTimer.Dispose()
+                IntConsoles = Nothing
+            End If
+            Me.disposed = True
+        End SyncLock
     End Sub
 
 #Region " IDisposable Support "

@@ -135,11 +135,12 @@ Public Class Wizard
         Else
             Previous_Button.Enabled = True
         End If
-        ' Finish is only ever enabled by Set_Timepicker_States. Here it is only disabled when
-        ' leaving frame 5, so on frame 5 it keeps whatever the time choices last set.
+        ' Finish is only ever enabled by Set_Timepicker_States. It is disabled when leaving frame 5
+        ' and set again from the time choices on coming back to it.
         If Wizard_Position = 5 Then
             'Disable next button at end
             Next_Button.Enabled = False
+            Set_Timepicker_States()
         Else
             Finish_Button.Enabled = False
             Next_Button.Enabled = True
@@ -302,8 +303,8 @@ Public Class Wizard
         End If
 
         ' Finish needs at least one on or off choice (dawn, dusk or a typed time). Either side
-        ' alone is enough.
-        If Option_Set Then
+        ' alone is enough. It also needs a chosen target device.
+        If Option_Set And Wizard_Target.SelectedIndex >= 0 Then
             Finish_Button.Enabled = True
         Else
             Finish_Button.Enabled = False
@@ -365,8 +366,8 @@ Public Class Wizard
     End Sub
 
     ''' <summary>
-    ''' Turning options off (one off event) also resets the choice to Every Day. It does not touch
-    ''' the individual day boxes.
+    ''' Turning options off (one off event) also resets the choice to Every Day, ticks every day box
+    ''' and clears the end date.
     ''' </summary>
     Private Sub Set_Day_Options(ByVal Day_Option_State As Boolean)
         ' *** Sets the state of the day options
@@ -387,6 +388,9 @@ Public Class Wizard
             Wizard_Weekdays_Check.Checked = False
             Wizard_Weekends_Check.Checked = False
             Wizard_Specific_Check.Checked = False
+            Set_Day_Checks("Alldays")
+            Wizard_End_Date_Check.Checked = False
+            Wizard_EndDateTimePicker.Enabled = False
         End If
     End Sub
 

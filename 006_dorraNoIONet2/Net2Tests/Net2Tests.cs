@@ -46,7 +46,7 @@ public class Net2Tests : IDisposable
                 controller.Devices.Select(d => d.ID).OrderBy(id => id));
         Assert.Equal(false, Front.Devices["door"].Value);
         Assert.Equal(new[] { "Unlocked", "Locked" }, Front.Devices["door"].Values.Select(v => v.Caption));
-        Assert.Equal(new object[] { true, false }, System.Controllers.Select(c => c.Devices["inputtampered"].Value).ToArray());
+        Assert.Equal(new object[] { false, true }, System.Controllers.Select(c => c.Devices["inputtampered"].Value).ToArray());
     }
 
     [Fact]

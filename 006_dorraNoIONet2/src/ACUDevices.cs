@@ -65,8 +65,7 @@ namespace dorraNo.IO.Net2 {
             relay0.UpdateState((status & OemClient.DoorStatusFlags.Locked) != OemClient.DoorStatusFlags.Locked);
             doorContact.UpdateState((status & OemClient.DoorStatusFlags.Open) == OemClient.DoorStatusFlags.Open);
             psu.UpdateState((status & OemClient.DoorStatusFlags.PowerSupplyFailure) == OemClient.DoorStatusFlags.PowerSupplyFailure);
-            // Tamper is inverted: the input reads true when the CasingTamper flag is clear.
-            tamper.UpdateState((status & OemClient.DoorStatusFlags.CasingTamper) != OemClient.DoorStatusFlags.CasingTamper);
+            tamper.UpdateState((status & OemClient.DoorStatusFlags.CasingTamper) == OemClient.DoorStatusFlags.CasingTamper);
             intruderAlarm.UpdateState((status & OemClient.DoorStatusFlags.Alarm) == OemClient.DoorStatusFlags.Alarm);
             alarm.UpdateState((status & OemClient.DoorStatusFlags.Emergency) == OemClient.DoorStatusFlags.Emergency);
         }

@@ -70,6 +70,8 @@ namespace dorraNo.IO.Net2 {
             // An empty host name means the local machine, which LogIn relies on when it calls
             // ConnectTo("").
             if (hostName == string.Empty) hostName = "localhost";
+            // A client from an earlier connection is closed first.
+            Shutdown();
             try {
                 // Any failure to construct the client is reported as a library installation
                 // problem.
@@ -80,8 +82,11 @@ namespace dorraNo.IO.Net2 {
             
             // Fetching the operators is used as the connection check, since a null result means
             // the server was not reached.
-            if (Client.GetListOfOperators() == null)
-                throw new IOSystemConnectionException("Unable to connect to the Paxton Net2 server. " + Client.LastErrorMessage);
+            if (Client.GetListOfOperators() == null) {
+                string error = Client.LastErrorMessage;
+                Shutdown();
+                throw new IOSystemConnectionException("Unable to connect to the Paxton Net2 server. " + error);
+            }
         }
 
         void ISystem.Login(string userName, string password) {
@@ -138,6 +143,9 @@ namespace dorraNo.IO.Net2 {
         }
 
         void RegisterEvents(){
+            // Removed first, so a second LogIn does not deliver each event twice.
+            Client.Net2AccessEvent -= new OemClient.Net2AcuEventHandler(Client_Net2AccessEvent);
+            Client.Net2DoorStatusChangedEvent -= new OemClient.Net2AcuEventHandler(Client_Net2DoorStatusChangedEvent);
             Client.Net2AccessEvent += new OemClient.Net2AcuEventHandler(Client_Net2AccessEvent);
             Client.Net2DoorStatusChangedEvent += new OemClient.Net2AcuEventHandler(Client_Net2DoorStatusChangedEvent);
             
@@ -160,7 +168,8 @@ namespace dorraNo.IO.Net2 {
         void Client_Net2AccessEvent(object sender, IEventView e) {
             Event event_ = new Event(this, e);
             // Raised on whichever thread the client library uses to deliver the event.
-            if (Codebase_NewIOEvent != null) Codebase_NewIOEvent(this, new NewIOEventEventArgs(event_));
+            EventHandler<NewIOEventEventArgs> handler = Codebase_NewIOEvent;
+            if (handler != null) handler(this, new NewIOEventEventArgs(event_));
 
             // Event accessor routines in a COM visible .NET class are not visible to COM clients.
             // Therefore, explicitly call a separate access routine so COM clients are notified too
