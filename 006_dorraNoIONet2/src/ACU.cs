@@ -100,7 +100,7 @@ namespace dorraNo.IO.Net2 {
             else if (interval == 0) function = ControlDoorFunction.HoldOpen;
             else function = ControlDoorFunction.TimedOpen;
 
-            parent.Client.ControlDoorEx(this.serialNumber, (byte)relay, (byte)function, interval, 0);
+            parent.Client.ControlDoorEx(this.serialNumber, relay, (byte)function, interval, 0);
         }
 
         /// <summary>

@@ -158,17 +158,17 @@ namespace dorraNo.IO.Net2 {
             }
         }
 
-        event EventHandler<NewIOEventEventArgs> Codebase_NewIOEvent;
+        event EventHandler<NewIOEventEventArgs> newIOEvent;
         public event EventHandler<NewIOEventEventArgs> NewIOEvent {
             // Subscriptions are serialized on this instance.
-            add { lock (this) Codebase_NewIOEvent += value; }
-            remove { lock (this) Codebase_NewIOEvent -= value; }
+            add { lock (this) newIOEvent += value; }
+            remove { lock (this) newIOEvent -= value; }
         }
 
         void Client_Net2AccessEvent(object sender, IEventView e) {
             Event event_ = new Event(this, e);
             // Raised on whichever thread the client library uses to deliver the event.
-            EventHandler<NewIOEventEventArgs> handler = Codebase_NewIOEvent;
+            EventHandler<NewIOEventEventArgs> handler = newIOEvent;
             if (handler != null) handler(this, new NewIOEventEventArgs(event_));
 
             // Event accessor routines in a COM visible .NET class are not visible to COM clients.
@@ -212,7 +212,7 @@ namespace dorraNo.IO.Net2 {
         public void Shutdown() {
             // Dropping the units means the next ACUs access rebuilds the list, which needs a new
             // Client.
-            if (units != null) units = null;
+            units = null;
             if (Client != null) {
                 Client.Dispose();
                 Client = null;
