@@ -25,12 +25,12 @@ namespace dorraNo.IO
 		public int Count { get { return items.Count; } }
 
 		#region IEnumerable
-		IEnumerator<DeviceValue> IEnumerable<DeviceValue>.GetEnumerator() { return (IEnumerator<DeviceValue>) items.GetEnumerator(); }
+		IEnumerator<DeviceValue> IEnumerable<DeviceValue>.GetEnumerator() { return items.GetEnumerator(); }
 		/// <summary>
 		/// DISPID -4 (DISPID_NEWENUM) is what lets COM clients use For Each over the values.
 		/// </summary>
 		[DispId( -4 )]
-		public IEnumerator GetEnumerator() { return (IEnumerator) items.GetEnumerator(); }
+		public IEnumerator GetEnumerator() { return items.GetEnumerator(); }
 		#endregion
 
 		#endregion

@@ -28,12 +28,12 @@ namespace dorraNo.IO
 		} }
 
 		#region IEnumerable
-		IEnumerator<IDevice> IEnumerable<IDevice>.GetEnumerator() { return (IEnumerator<IDevice>) items.GetEnumerator(); }
+		IEnumerator<IDevice> IEnumerable<IDevice>.GetEnumerator() { return items.GetEnumerator(); }
 		/// <summary>
 		/// DISPID -4 makes the collection enumerable from COM.
 		/// </summary>
 		[DispId( -4 )]
-		public virtual IEnumerator GetEnumerator() { return (IEnumerator) items.GetEnumerator(); }
+		public virtual IEnumerator GetEnumerator() { return items.GetEnumerator(); }
 		#endregion
 
 		#endregion
