@@ -80,7 +80,6 @@ Module Common
     Public Sub Load_Schedule_List()
         'Variables
         Dim objReader As IO.StreamReader
-        Dim X As Integer
         Dim Line As String
         Dim File As IO.FileInfo
 
@@ -101,7 +100,6 @@ Module Common
                     ' The count restarts, so a shorter file replaces the list. Entries beyond the
                     ' new count stay in the arrays but are never processed.
                     Number_Of_Scheduled_Items = 0
-                    X = 0
                     Do
                         Line = objReader.ReadLine()
                         ' Lines past the arrays' last index (256) are not loaded.
@@ -127,7 +125,6 @@ Module Common
         'Reads the scheduler settings from the Scheduler.setx file
         'Variables
         Dim objReader As IO.StreamReader
-        Dim X As Integer
         Dim Line As String
         Dim File As String
 
@@ -136,7 +133,6 @@ Module Common
             objReader = New System.IO.StreamReader(Path_To_File & "\i-Catcher Console\Settings\Scheduler.setx")
             Line = ""
             File = ""
-            X = 0
             Do
                 Line = objReader.ReadLine()
                 If Line Is Nothing = False Then
@@ -190,15 +186,14 @@ Module Common
     Public Function Return_Tag_Value(ByVal Search_Tag As String, ByVal String_To_Search As String) As String
         'Extracts values from between XML tags. 
         'Variables
-        Dim X As Integer
-        Dim Temp1 As Integer
+        Dim Start_Tag_Length As Integer
         Dim End_Tag_Position As Integer
         Dim Start_Tag_Position As Integer
         Dim Start_Tag As String
         Dim End_Tag As String
 
         'Set tags
-        Temp1 = Len(Search_Tag) + 2
+        Start_Tag_Length = Len(Search_Tag) + 2
         Start_Tag = "<" & Search_Tag & ">"
         End_Tag = "</" & Search_Tag & ">"
         'Find positions in string of tags
@@ -207,7 +202,7 @@ Module Common
         'Check we do have the tags
         If Start_Tag_Position <> 0 And End_Tag_Position <> 0 Then
             'Return the string between the tags
-            Return_Tag_Value = Mid(String_To_Search, Start_Tag_Position + Temp1, End_Tag_Position - (Start_Tag_Position + Temp1))
+            Return_Tag_Value = Mid(String_To_Search, Start_Tag_Position + Start_Tag_Length, End_Tag_Position - (Start_Tag_Position + Start_Tag_Length))
         Else
             'Error - no value so return an empty string and log an error
             Return_Tag_Value = ""
@@ -396,7 +391,6 @@ Module Common
         Try
             'Opens a page on the Console that changes the state of the requested device. The page is OPENED and BROWSED - the information is not downloaded
             Dim intTotalBytes As Integer
-            Dim intBytesRead As Integer
             Dim intReadPosition As Integer
             Dim objWebRequest As HttpWebRequest
             Dim objWebResponse As HttpWebResponse
@@ -441,7 +435,6 @@ Module Common
         Try
             'Opens a page on the Console that changes the state of the requested device to the OPPOSITE of the current state. The page is OPENED and BROWSED - the information is not downloaded
             Dim intTotalBytes As Integer
-            Dim intBytesRead As Integer
             Dim intReadPosition As Integer
             Dim objWebRequest As HttpWebRequest
             Dim objWebResponse As HttpWebResponse
