@@ -96,7 +96,7 @@ Public Class SchedulerTests
         TimeZoneInfo.ClearCachedData()
         Try
             For Reading As Integer = 1 To 20
-                Assert.Equal(9, OS())
+                Assert.Equal(9, OffsetFromGMT())
             Next
             Get_Sun_Times()
             Assert.EndsWith("Offset from GMT 9", Sun_Settings_String)

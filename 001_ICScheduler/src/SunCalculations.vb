@@ -6,7 +6,7 @@ Module SunCalculations
         Dim Settings As String
         ' Read on every run, so a scheduler that runs past midnight or a clock change uses today's
         ' day and offset.
-        tz = OS()
+        tz = OffsetFromGMT()
         yday = System.DateTime.Now.DayOfYear
         If System_Longitude <> "" Then
             ' Val returns 0 for text that does not start with a number.
@@ -47,7 +47,7 @@ Module SunCalculations
     ''' <summary>
     ''' Set when the module is first used and again by each Get_Sun_Times, like yday below.
     ''' </summary>
-    Dim tz As Integer = OS() ' Offset from GMT 
+    Dim tz As Integer = OffsetFromGMT() ' Offset from GMT 
     Dim yday As Integer = (System.DateTime.Now.DayOfYear) ' Day of the year between Jan 1 and Dec 31
     Dim isRise As Boolean = True
 
@@ -135,7 +135,7 @@ Module SunCalculations
         Return Shour & ":" & Smin & ":00"
     End Function
 
-    Public Function OS() As Integer
+    Public Function OffsetFromGMT() As Integer
         Dim tinT As Integer
 
         Dim t As DateTime = System.DateTime.Now
