@@ -99,7 +99,7 @@ Public Class RemoteConsoles
         Dim Consoles As Dictionary(Of String, RemoteConsole) = IntConsoles
         If Consoles Is Nothing Then Exit Sub
         'Determine if we should read detailed data from the device.
-        Dim UpdateDevices = (DateTime.UtcNow.Subtract(LastDeviceUpdate).TotalMilliseconds > 5000)
+        Dim UpdateDevices = (DateTime.UtcNow.Subtract(LastDeviceUpdate).TotalMilliseconds > pingInterval)
         ' LastDeviceUpdate starts at DateTime.MinValue, so the first tick updates devices. Because
         ' ticks are 5000 ms apart plus the callback's run time, most ticks pass this test.
         If UpdateDevices Then LastDeviceUpdate = DateTime.UtcNow
