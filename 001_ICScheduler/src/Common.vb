@@ -250,9 +250,6 @@ Module Common
         Dim Schedule_Start_Date_To_Check As System.DateTime
         Dim Schedule_Set_On_By_Schedule As Boolean
         Dim Simulation_Step_Variation As Integer
-        ' When the previous tick fell on an earlier day the window wraps past midnight: it runs from
-        ' that tick's time to midnight and from midnight to now.
-        Dim Window_Wraps As Boolean = Time_Schedule_Last_Checked.Date < Schedule_Run_Date.Date
 
         If First_Run = False Then                               'Is this a first run of this program        
             For X = 1 To Number_Of_Scheduled_Items              'Step through the events list
@@ -315,7 +312,7 @@ Module Common
                         If Schedule_End_Date(X) = "Not set" Or (Schedule_End_Date(X) <> "Not set" And Schedule_End_Date_To_Check >= Schedule_Run_Date.Date) Then
                             ' Example: previous tick 18:00:00, now 18:00:09.733. An on time of
                             ' 18:00:05 falls inside the window and fires.
-                            If (Schedule_On_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay Or Window_Wraps) And (Schedule_On_Time_To_Check <= Schedule_Run_Date.TimeOfDay Or (Window_Wraps And Schedule_On_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay)) Then
+                            If In_Check_Window(Schedule_On_Time_To_Check, Schedule_Run_Date) Then
                                 Call Add_Log_Entry("Action switch " & Schedule_Target(X) & " On")
                                 If Schedule_Target_Type(X) = "Device" Then
                                     Schedule_Set_On_By_Schedule = True
@@ -326,7 +323,7 @@ Module Common
                     End If
                     If Schedule_Start_Date_To_Check <= Schedule_Run_Date.Date And Schedule_Off_Time(X) <> "Not set" Then
                         If Schedule_End_Date(X) = "Not set" Or (Schedule_End_Date(X) <> "Not set" And Schedule_End_Date_To_Check >= Schedule_Run_Date.Date) Then
-                            If (Schedule_Off_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay Or Window_Wraps) And (Schedule_Off_Time_To_Check <= Schedule_Run_Date.TimeOfDay Or (Window_Wraps And Schedule_Off_Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay)) And Schedule_Enabled(X) = "True" Then
+                            If In_Check_Window(Schedule_Off_Time_To_Check, Schedule_Run_Date) And Schedule_Enabled(X) = "True" Then
                                 Call Add_Log_Entry("Action switch " & Schedule_Target(X) & " Off")
                                 If Schedule_Target_Type(X) = "Device" Then
                                     Schedule_Set_On_By_Schedule = True
@@ -381,6 +378,18 @@ Module Common
         End If
         Time_Schedule_Last_Checked = Schedule_Run_Date
     End Sub
+
+    ''' <summary>
+    ''' True when the time lies between the previous tick's time of day and now. When the previous
+    ''' tick fell on an earlier day the window wraps past midnight: it runs from that tick's time to
+    ''' midnight and from midnight to now.
+    ''' </summary>
+    Private Function In_Check_Window(ByVal Time_To_Check As TimeSpan, ByVal Schedule_Run_Date As System.DateTime) As Boolean
+        If Time_Schedule_Last_Checked.Date < Schedule_Run_Date.Date Then
+            Return Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay Or Time_To_Check <= Schedule_Run_Date.TimeOfDay
+        End If
+        Return Time_To_Check >= Time_Schedule_Last_Checked.TimeOfDay And Time_To_Check <= Schedule_Run_Date.TimeOfDay
+    End Function
 
     ''' <summary>
     ''' Sends a GET to setsensor.htm with value "1" for on and "0" for off. Failures such as an
